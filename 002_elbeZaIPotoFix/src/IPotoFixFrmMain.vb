@@ -490,6 +490,8 @@ Public Class IPotoFixFrmMain
         ' configuration.
         oConfig.Write("Fic", IPotoFixCurrentCfg.sCurrentFileName, cfgPath)
         NotifyIcon1.Visible = False
+        ' Mono's Application.Exit raises Closing on this form again: unhooked, the question is asked once.
+        RemoveHandler MyBase.Closing, AddressOf frmMain_Closing
         Application.Exit()
     End Sub
 

@@ -1,0 +1,61 @@
+Imports System.Reflection
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+' What the tests share: a scratch folder, the main window opened as Sub Main opens it, and the
+' closing of the message boxes that the code under test shows.
+Friend Module Helpers
+
+    ' A new empty folder under the system's temporary folder
+    Friend Function NewFolder() As String
+        Dim s As String = Path.Combine(Path.GetTempPath(), "ipotofix-tests", Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(s)
+        Return s
+    End Function
+
+    ' The .cfg file beside the exe: "Fic" and the update settings
+    Friend Function ExeCfg() As String
+        Return Path.ChangeExtension(GetType(IPotoFixFrmMain).Assembly.Location, "cfg")
+    End Function
+
+    ' The main window as Sub Main opens it, its log in a new folder, the start countdown stopped
+    Friend Function OpenMainWindow() As IPotoFixFrmMain
+        modIpotoFix.sCurrentLogFile = Path.Combine(NewFolder(), "log.txt")
+        Dim f As New IPotoFixFrmMain()
+        f.tmStartup.Enabled = False
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    Friend Function Settings(ByVal f As IPotoFixFrmMain) As IPotoFixConfiguration
+        Return CType(GetType(IPotoFixFrmMain).GetProperty("IPotoFixCurrentCfg", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f, Nothing), IPotoFixConfiguration)
+    End Function
+
+    Friend Function LogText() As String
+        Return If(File.Exists(modIpotoFix.sCurrentLogFile), File.ReadAllText(modIpotoFix.sCurrentLogFile), "")
+    End Function
+
+    ' Runs act; every message box it shows is answered with answer. Returns their texts in order.
+    Friend Function Boxes(ByVal act As Action, Optional ByVal answer As DialogResult = DialogResult.OK) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim seen As New HashSet(Of Form)
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each box As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                   If box.GetType().Name = "MessageBoxForm" AndAlso seen.Add(box) Then
+                                       texts.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
+                                       box.DialogResult = answer
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            act()
+        Finally
+            t.Dispose()
+        End Try
+        Return texts
+    End Function
+
+End Module
