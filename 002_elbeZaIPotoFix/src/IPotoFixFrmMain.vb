@@ -946,6 +946,7 @@ Public Class IPotoFixFrmMain
         Try
 
             objMessage.To = IPotoFixCurrentCfg.Email
+            objMessage.From = IPotoFixCurrentCfg.Email
             ' The subject starts with the current timestamp in yyyy-MM-dd HH:mm:ss form, followed
             ' by the last IP found.
             objMessage.Subject = "[" & Format(Now, "yyyy-MM-dd HH:mm:ss") & "] IPotoFix IP = " & sMaDernièreIP

@@ -1,3 +1,4 @@
+Imports System.Diagnostics
 Imports System.Reflection
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -34,6 +35,35 @@ Friend Module Helpers
 
     Friend Function LogText() As String
         Return If(File.Exists(modIpotoFix.sCurrentLogFile), File.ReadAllText(modIpotoFix.sCurrentLogFile), "")
+    End Function
+
+    ' Waits up to seconds for cond; False if it never held
+    Friend Function Within(ByVal seconds As Integer, ByVal cond As Func(Of Boolean)) As Boolean
+        Dim limit As Date = Now.AddSeconds(seconds)
+        Do Until cond()
+            If Now > limit Then Return False
+            Threading.Thread.Sleep(200)
+        Loop
+        Return True
+    End Function
+
+    Friend Sub PutFirstOnPath(ByVal folder As String)
+        Environment.SetEnvironmentVariable("PATH", folder & ":" & Environment.GetEnvironmentVariable("PATH"))
+    End Sub
+
+    ' The stand-ins of stubs/ first on PATH, as the start command puts them
+    Friend Sub StubsOnPath()
+        PutFirstOnPath(Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs")))
+    End Sub
+
+    ' Puts a program named name first on PATH that adds its arguments as a line to the file returned
+    Friend Function Recorder(ByVal name As String) As String
+        Dim bin As String = NewFolder()
+        Dim record As String = Path.Combine(bin, "args.txt")
+        File.WriteAllText(Path.Combine(bin, name), "#!/bin/sh" & vbLf & "echo ""$*"" >> '" & record & "'" & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(bin, name)).WaitForExit()
+        PutFirstOnPath(bin)
+        Return record
     End Function
 
     ' Runs act; every message box it shows is answered with answer. Returns their texts in order.

@@ -23,15 +23,6 @@ Public Class StartTests
         End Using
     End Function
 
-    Private Function Within(ByVal seconds As Integer, ByVal cond As Func(Of Boolean)) As Boolean
-        Dim limit As Date = Now.AddSeconds(seconds)
-        Do Until cond()
-            If Now > limit Then Return False
-            Threading.Thread.Sleep(200)
-        Loop
-        Return True
-    End Function
-
     <Fact>
     Public Sub FirstCopyLogsItsStartAndASecondCopyIsRefused()
         Dim home As String = NewFolder()

@@ -1,0 +1,121 @@
+Imports System.Net
+Imports System.Text
+
+' Jobs 5 to 8: the page published through the menus and the auto-verification, to local servers.
+Public Class PublishTests
+    Implements IClassFixture(Of LocalServers)
+
+    Private ReadOnly S As LocalServers
+    Private ReadOnly Page As String
+
+    Public Sub New(ByVal servers As LocalServers)
+        S = servers
+        Page = Path.Combine(S.Root, "ipotofix.htm")
+        File.Delete(Page)
+        ' The program writes its C:\ files in its working folder, and runs ftp from PATH
+        Environment.CurrentDirectory = NewFolder()
+        StubsOnPath()
+    End Sub
+
+    ' The main window with a configuration that points at the local servers
+    Private Function Publisher() As IPotoFixFrmMain
+        File.Delete(ExeCfg())
+        Dim f As IPotoFixFrmMain = OpenMainWindow()
+        With Settings(f)
+            .FTPServer = "127.0.0.1 " & S.FtpPort
+            .FTPLogin = "moi"
+            .FTPPassword = "secret"
+            .WebPageUrl = S.Url("ipotofix.htm")
+            .TestUrl = "127.0.0.1:" & S.HttpPort
+            .CheckIPOnLine = True
+            .CheckIPServeur = S.Url("checkip.html")
+        End With
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub ConnexionOuvertePublishesTheIPReadOnlineAndMailsIt()
+        Dim f As IPotoFixFrmMain = Publisher()
+        Settings(f).Email = "moi@localhost"
+        Settings(f).Smtp = "127.0.0.1"
+        Assert.Empty(Boxes(Sub() f.mnuActionUpdateOpen.PerformClick()))
+        Assert.Contains("<a href=""ftp://203.0.113.9"" target=""_blank"">ENTREZ</a>", File.ReadAllText(Page, Encoding.Unicode))
+        Assert.Contains("Page ipotofix.htm transférée avec succés : connexion ouverte (" & S.Url("ipotofix.htm") & ")", LogText())
+        Assert.True(Within(10, Function() S.Mail().Contains("] IPotoFix IP = 203.0.113.9")), S.Mail())
+        Assert.Contains("Email envoyé à moi@localhost", LogText())
+        Assert.False(File.Exists("C:\ipotofix.htm"))
+        f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ConnexionFermeePublishesTheClosedTextWithoutLink()
+        Dim f As IPotoFixFrmMain = Publisher()
+        Assert.Empty(Boxes(Sub() f.mnuActionUpdateClose.PerformClick()))
+        Dim sPage As String = File.ReadAllText(Page, Encoding.Unicode)
+        Assert.Contains("<H2 align=center>Connexion fermée pour le moment</H2>", sPage)
+        Assert.DoesNotContain("203.0.113.9", sPage)
+        Assert.Contains("transférée avec succés : connexion fermée", LogText())
+        f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub PageServedDifferentlyIsPublishedAgainOnTheNextCheck()
+        Dim f As IPotoFixFrmMain = Publisher()
+        File.WriteAllText(Path.Combine(S.Root, "autre.htm"), "autre")
+        Settings(f).WebPageUrl = S.Url("autre.htm")
+        Boxes(Sub() f.mnuActionUpdateOpen.PerformClick())
+        Assert.Contains("Page ipotofix.htm non transférée (retente dans qq instant). (" & S.Url("autre.htm") & ")", LogText())
+
+        Settings(f).WebPageUrl = S.Url("ipotofix.htm")
+        File.Delete(Page)
+        f._AutoVerifEnabled = True
+        Assert.True(File.Exists(Page))
+        Assert.Contains("transférée avec succés : connexion ouverte", LogText())
+        f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub WithoutFTPServerTheQuietCheckPublishesNothing()
+        Dim f As IPotoFixFrmMain = Publisher()
+        Settings(f).FTPServer = ""
+        Settings(f).CheckIPOnLine = False
+        Assert.Empty(Boxes(Sub() f._AutoVerifEnabled = True))
+        Assert.Contains("Connecté - IP " & Dns.GetHostByName(Dns.GetHostName()).AddressList(0).ToString(), LogText())
+        Assert.DoesNotContain("transférée", LogText())
+        Assert.False(File.Exists(Page))
+        Assert.False(File.Exists("C:\ipotofix.htm"))
+        f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub NotConnectedIsLoggedOncePerOutageAndDials()
+        Dim rasdial As String = Recorder("Rasdial.exe")
+        Dim f As IPotoFixFrmMain = Publisher()
+        With Settings(f)
+            .TestUrl = "127.0.0.1:" & LocalServers.FreePort()
+            .RASName = "Maison"
+            .RASLogin = "moi"
+            .RASPassword = "secret"
+            .RASPhone = "0123"
+        End With
+        Assert.Empty(Boxes(Sub()
+                               f._AutoVerifEnabled = True
+                               f._AutoVerifEnabled = True
+                           End Sub))
+        Assert.Equal(" Non connecté", f.StatusBarPanel1.Text)
+        Assert.Single(File.ReadAllLines(modIpotoFix.sCurrentLogFile), Function(l) l.EndsWith("]  Non connecté"))
+        Assert.Equal({"Maison moi secret /phone:0123", "Maison moi secret /phone:0123"}, File.ReadAllLines(rasdial))
+        f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub FtpSendUploadsIntoTheRemoteFolder()
+        Dim sLocal As String = NewFolder() & "/"
+        File.WriteAllText(sLocal & "ipotofix2.dat", "Version=2.1")
+        Directory.CreateDirectory(Path.Combine(S.Root, "zip", "ver"))
+        Assert.True(New Ftp().Send("127.0.0.1:" & S.FtpPort, "moi", "secret", "ipotofix2.dat", sLocal, "zip/ver"))
+        Assert.Equal("Version=2.1", File.ReadAllText(Path.Combine(S.Root, "zip", "ver", "ipotofix2.dat")))
+        Assert.False(New Ftp().Send("127.0.0.1:" & S.FtpPort, "moi", "faux", "ipotofix2.dat", sLocal, "zip/ver"))
+    End Sub
+
+End Class
