@@ -88,4 +88,30 @@ Friend Module Helpers
         Return texts
     End Function
 
+    ' Runs act; the first form of type T that it shows is handed to onShown, then closed
+    Friend Sub WhenShown(Of T As Form)(ByVal act As Action, ByVal onShown As Action(Of T))
+        Dim shown As Boolean = False
+        Dim failure As Exception = Nothing
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                Dim dlg As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                                If dlg Is Nothing OrElse shown Then Return
+                                shown = True
+                                Try
+                                    onShown(dlg)
+                                Catch ex As Exception
+                                    failure = ex
+                                End Try
+                                dlg.Close()
+                            End Sub
+        tm.Start()
+        Try
+            act()
+        Finally
+            tm.Dispose()
+        End Try
+        If failure IsNot Nothing Then Throw failure
+        Assert.True(shown)
+    End Sub
+
 End Module
