@@ -50,7 +50,9 @@ Public Class PublishTests
     <Fact>
     Public Sub ConnexionFermeePublishesTheClosedTextWithoutLink()
         Dim f As IPotoFixFrmMain = Publisher()
-        Assert.Empty(Boxes(Sub() f.mnuActionUpdateClose.PerformClick()))
+        ' The toolbar's "MàJ en 'Fermé'" button, as a click raises it
+        Dim click As Reflection.MethodInfo = GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Assert.Empty(Boxes(Sub() click.Invoke(f.ToolBar1, {New ToolBarButtonClickEventArgs(f.ToolBarButton2)})))
         Dim sPage As String = File.ReadAllText(Page, Encoding.Unicode)
         Assert.Contains("<H2 align=center>Connexion fermée pour le moment</H2>", sPage)
         Assert.DoesNotContain("203.0.113.9", sPage)
@@ -105,6 +107,45 @@ Public Class PublishTests
         Assert.Equal(" Non connecté", f.StatusBarPanel1.Text)
         Assert.Single(File.ReadAllLines(modIpotoFix.sCurrentLogFile), Function(l) l.EndsWith("]  Non connecté"))
         Assert.Equal({"Maison moi secret /phone:0123", "Maison moi secret /phone:0123"}, File.ReadAllLines(rasdial))
+        f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub CountdownStartsTheChecksAndTheButtonStopsAndResumesThem()
+        Dim f As IPotoFixFrmMain = Publisher()
+        Settings(f).TestUrl = "127.0.0.1:" & LocalServers.FreePort()
+        Dim texts As New List(Of String)
+        AddHandler f.btnIPotoFixEnable.TextChanged, Sub() texts.Add(f.btnIPotoFixEnable.Text)
+        f.tmStartup.Interval = 10
+        f.tmStartup.Enabled = True
+        Assert.True(Within(10, Function()
+                                   Application.DoEvents()
+                                   Return Not f.tmStartup.Enabled
+                               End Function))
+        Assert.Equal({"Auto-vérification dans 5 secondes - Annuler", "Auto-vérification dans 4 secondes - Annuler",
+                      "Auto-vérification dans 3 secondes - Annuler", "Auto-vérification dans 2 secondes - Annuler",
+                      "Auto-vérification dans 1 seconde - Annuler", "Auto-vérification dans 0 seconde - Annuler",
+                      "Arrêter l'auto-vérification"}, texts)
+        Assert.Equal(" Non connecté", f.StatusBarPanel1.Text)
+        Assert.True(f.tmVerifChangeIP.Enabled)
+
+        f.btnIPotoFixEnable.PerformClick()
+        Assert.Equal("Reprendre l'auto-vérification", f.btnIPotoFixEnable.Text)
+        Assert.False(f.tmVerifChangeIP.Enabled)
+        f.btnIPotoFixEnable.PerformClick()
+        Assert.True(f.tmVerifChangeIP.Enabled)
+        f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ClickDuringTheCountdownCancelsIt()
+        Dim f As IPotoFixFrmMain = Publisher()
+        f.tmStartup.Enabled = True
+        f.btnIPotoFixEnable.PerformClick()
+        Assert.False(f.tmStartup.Enabled)
+        Assert.False(f.tmVerifChangeIP.Enabled)
+        Assert.Equal("Reprendre l'auto-vérification", f.btnIPotoFixEnable.Text)
+        Assert.DoesNotContain("Connecté", LogText())
         f.Dispose()
     End Sub
 
