@@ -29,6 +29,18 @@ Friend Module Helpers
         Return f
     End Function
 
+    ' The main window reopening a configuration saved as maison.ipotofix, set first by configure
+    Friend Function OpenWithSavedFile(ByVal configure As Action(Of IPotoFixConfiguration)) As IPotoFixFrmMain
+        Dim sFile As String = Path.Combine(NewFolder(), "maison.ipotofix")
+        Dim cfg As New IPotoFixConfiguration()
+        cfg.CreateNew()
+        configure(cfg)
+        cfg.IOFile(sFile, True)
+        File.Delete(ExeCfg())
+        Call New Cfg().Write("Fic", sFile, ExeCfg())
+        Return OpenMainWindow()
+    End Function
+
     Friend Function Settings(ByVal f As IPotoFixFrmMain) As IPotoFixConfiguration
         Return CType(GetType(IPotoFixFrmMain).GetProperty("IPotoFixCurrentCfg", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f, Nothing), IPotoFixConfiguration)
     End Function

@@ -3,21 +3,15 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub LoadReopensTheFileNamedUnderFicAndQuitWritesItBack()
-        Dim sFile As String = Path.Combine(NewFolder(), "maison.ipotofix")
-        Dim saved As New IPotoFixConfiguration()
-        saved.CreateNew()
-        saved.WebPageName = "moi.htm"
-        saved.App1Name = "Serveur FTP"
-        saved.IOFile(sFile, True)
-        File.Delete(ExeCfg())
-        Call New Cfg().Write("Fic", sFile, ExeCfg())
-
-        Dim f As IPotoFixFrmMain = OpenMainWindow()
+        Dim f As IPotoFixFrmMain = OpenWithSavedFile(Sub(cfg)
+                                                         cfg.WebPageName = "moi.htm"
+                                                         cfg.App1Name = "Serveur FTP"
+                                                     End Sub)
         Assert.Equal("IPotoFix - maison", f.Text)
         Assert.Equal("moi.htm", Settings(f).WebPageName)
         Assert.Equal("Serveur FTP", f.mnuActionPerso1.Text)
         Assert.Equal("Serveur FTP", f.mnuContextPerso1.Text)
-        Assert.Contains("Le fichier 'cfg' = " & sFile, LogText())
+        Assert.Contains("Le fichier 'cfg' = " & Settings(f).sCurrentFileName, LogText())
 
         f.mnuNouveau.PerformClick()
         f.Close()

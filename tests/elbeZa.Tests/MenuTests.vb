@@ -1,16 +1,8 @@
 ' The other menus of the main window (jobs 3 and 10 to 18), run as their menu items run them.
 Public Class MenuTests
 
-    ' The main window with a saved configuration "maison" open
     Private Function WithSavedFile() As IPotoFixFrmMain
-        Dim sFile As String = Path.Combine(NewFolder(), "maison.ipotofix")
-        Dim cfg As New IPotoFixConfiguration()
-        cfg.CreateNew()
-        cfg.ClosedText = "Fermé"
-        cfg.IOFile(sFile, True)
-        File.Delete(ExeCfg())
-        Call New Cfg().Write("Fic", sFile, ExeCfg())
-        Return OpenMainWindow()
+        Return OpenWithSavedFile(Sub(cfg) cfg.ClosedText = "Fermé")
     End Function
 
     <Fact>
