@@ -21,6 +21,10 @@ Friend Module Helpers
 
     ' The main window as Sub Main opens it, its log in a new folder, the start countdown stopped
     Friend Function OpenMainWindow() As IPotoFixFrmMain
+        ' A window that a failed test left open would answer a later Application.Exit with a question
+        For Each left As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            left.Dispose()
+        Next
         modIpotoFix.sCurrentLogFile = Path.Combine(NewFolder(), "log.txt")
         Dim f As New IPotoFixFrmMain()
         f.tmStartup.Enabled = False

@@ -31,6 +31,7 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub TestFrqIsKeptBetween5And3600AndSetsThePollInterval()
+        File.Delete(ExeCfg())
         Dim f As IPotoFixFrmMain = OpenMainWindow()
         Dim cfg As IPotoFixConfiguration = Settings(f)
         Assert.Empty(Boxes(Sub() cfg.TestFrq = "5"))
