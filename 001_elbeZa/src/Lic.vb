@@ -82,7 +82,7 @@ Public Class Lic
         InfoVer.Write("Version", Me._AppVersion.Text, "c:\" & Me._UpdateFlN)
         ftpClient = New Ftp
         Me.Cursor = Cursors.AppStarting
-        If ftpClient.Send(Me._UpdateFtp, Me._UpdateLog, Me._UpdatePas, Me._UpdateFlN, "C:\", Me._UpdateDir) Then
+        If ftpClient.Send(Me._UpdateFtp, Me._UpdateLog, Me._UpdatePas, Me._UpdateFlN, "c:\", Me._UpdateDir) Then
             Me._UpdateResult.Text = "Fin de l'envoi sur internet."
         Else
             Me._UpdateResult.Text = "Echec de l'envoi sur internet."

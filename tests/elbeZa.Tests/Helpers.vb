@@ -104,6 +104,25 @@ Friend Module Helpers
         Return texts
     End Function
 
+    ' Runs act; the InputBox that it shows gets text typed in, then its OK button clicked
+    Friend Sub InputBoxAnswered(ByVal text As String, ByVal act As Action)
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each box As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                   If box.Modal AndAlso box.Visible AndAlso box.AcceptButton IsNot Nothing Then
+                                       box.Controls.OfType(Of TextBox)().Single().Text = text
+                                       box.AcceptButton.PerformClick()
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            act()
+        Finally
+            t.Dispose()
+        End Try
+    End Sub
+
     ' Runs act; the first form of type T that it shows is handed to onShown, then closed
     Friend Sub WhenShown(Of T As Form)(ByVal act As Action, ByVal onShown As Action(Of T))
         Dim shown As Boolean = False

@@ -149,14 +149,30 @@ Public Class PublishTests
         f.Dispose()
     End Sub
 
+    ' Job 19: the reserved tool of the About box puts the version file on the update FTP server
     <Fact>
-    Public Sub FtpSendUploadsIntoTheRemoteFolder()
-        Dim sLocal As String = NewFolder() & "/"
-        File.WriteAllText(sLocal & "ipotofix2.dat", "Version=2.1")
-        Directory.CreateDirectory(Path.Combine(S.Root, "zip", "ver"))
-        Assert.True(New Ftp().Send("127.0.0.1:" & S.FtpPort, "moi", "secret", "ipotofix2.dat", sLocal, "zip/ver"))
-        Assert.Equal("Version=2.1", File.ReadAllText(Path.Combine(S.Root, "zip", "ver", "ipotofix2.dat")))
-        Assert.False(New Ftp().Send("127.0.0.1:" & S.FtpPort, "moi", "faux", "ipotofix2.dat", sLocal, "zip/ver"))
+    Public Sub ReservedToolSendsTheVersionFileOnlyWithThePassword()
+        Dim sSent As String = Path.Combine(S.Root, "zip", "ver", "ipotofix2.dat")
+        Directory.CreateDirectory(Path.GetDirectoryName(sSent))
+        Dim dlg As New Lic()
+        dlg._AppVersion.Text = "2.1"
+        dlg._UpdateDns = "127.0.0.1:" & S.HttpPort
+        dlg._UpdateFtp = "127.0.0.1:" & S.FtpPort
+        dlg._UpdateLog = "moi"
+        dlg._UpdatePas = "secret"
+        dlg._UpdateDir = "zip/ver"
+        dlg._UpdateFlN = "ipotofix2.dat"
+        dlg.Show()
+        dlg.TabControl1.SelectedTab = dlg.tbSupport
+
+        InputBoxAnswered("faux", Sub() dlg.cmdMettreSurSite.PerformClick())
+        Assert.False(File.Exists(sSent))
+
+        InputBoxAnswered("<ADMIN_PASSWORD>", Sub() dlg.cmdMettreSurSite.PerformClick())
+        Assert.Equal("Fin de l'envoi sur internet.", dlg._UpdateResult.Text)
+        Assert.Equal({"Version=2.1"}, File.ReadAllLines(sSent))
+        Assert.False(File.Exists("c:\ipotofix2.dat"))
+        dlg.Dispose()
     End Sub
 
 End Class
