@@ -82,39 +82,10 @@ Friend Module Helpers
         Return record
     End Function
 
-    ' Runs act; every message box it shows is answered with answer. Returns their texts in order.
-    Friend Function Boxes(ByVal act As Action, Optional ByVal answer As DialogResult = DialogResult.OK) As List(Of String)
-        Dim texts As New List(Of String)
-        Dim seen As New HashSet(Of Form)
+    ' Runs act while onTick runs every 50 ms on the UI thread, also inside the dialogs that act shows
+    Private Sub WhileTicking(ByVal onTick As Action, ByVal act As Action)
         Dim t As New Timer With {.Interval = 50}
-        AddHandler t.Tick, Sub()
-                               For Each box As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                   If box.GetType().Name = "MessageBoxForm" AndAlso seen.Add(box) Then
-                                       texts.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
-                                       box.DialogResult = answer
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            act()
-        Finally
-            t.Dispose()
-        End Try
-        Return texts
-    End Function
-
-    ' Runs act; the InputBox that it shows gets text typed in, then its OK button clicked
-    Friend Sub InputBoxAnswered(ByVal text As String, ByVal act As Action)
-        Dim t As New Timer With {.Interval = 50}
-        AddHandler t.Tick, Sub()
-                               For Each box As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                   If box.Modal AndAlso box.Visible AndAlso box.AcceptButton IsNot Nothing Then
-                                       box.Controls.OfType(Of TextBox)().Single().Text = text
-                                       box.AcceptButton.PerformClick()
-                                   End If
-                               Next
-                           End Sub
+        AddHandler t.Tick, Sub() onTick()
         t.Start()
         Try
             act()
@@ -123,28 +94,48 @@ Friend Module Helpers
         End Try
     End Sub
 
+    ' Runs act; every message box it shows is answered with answer. Returns their texts in order.
+    Friend Function Boxes(ByVal act As Action, Optional ByVal answer As DialogResult = DialogResult.OK) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim seen As New HashSet(Of Form)
+        WhileTicking(Sub()
+                         For Each box As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                             If box.GetType().Name = "MessageBoxForm" AndAlso seen.Add(box) Then
+                                 texts.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
+                                 box.DialogResult = answer
+                             End If
+                         Next
+                     End Sub, act)
+        Return texts
+    End Function
+
+    ' Runs act; the InputBox that it shows gets text typed in, then its OK button clicked
+    Friend Sub InputBoxAnswered(ByVal text As String, ByVal act As Action)
+        WhileTicking(Sub()
+                         For Each box As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                             If box.Modal AndAlso box.Visible AndAlso box.AcceptButton IsNot Nothing Then
+                                 box.Controls.OfType(Of TextBox)().Single().Text = text
+                                 box.AcceptButton.PerformClick()
+                             End If
+                         Next
+                     End Sub, act)
+    End Sub
+
     ' Runs act; the first form of type T that it shows is handed to onShown, then closed
     Friend Sub WhenShown(Of T As Form)(ByVal act As Action, ByVal onShown As Action(Of T))
         Dim shown As Boolean = False
         Dim failure As Exception = Nothing
-        Dim tm As New Timer With {.Interval = 50}
-        AddHandler tm.Tick, Sub()
-                                Dim dlg As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-                                If dlg Is Nothing OrElse shown Then Return
-                                shown = True
-                                Try
-                                    onShown(dlg)
-                                Catch ex As Exception
-                                    failure = ex
-                                End Try
-                                dlg.Close()
-                            End Sub
-        tm.Start()
-        Try
-            act()
-        Finally
-            tm.Dispose()
-        End Try
+        WhileTicking(Sub()
+                         Dim dlg As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                         If dlg Is Nothing OrElse shown Then Return
+                         shown = True
+                         Try
+                             onShown(dlg)
+                         Catch ex As Exception
+                             failure = ex
+                         End Try
+                         dlg.Close()
+                     End Sub, act)
         If failure IsNot Nothing Then Throw failure
         Assert.True(shown)
     End Sub
