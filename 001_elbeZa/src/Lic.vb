@@ -68,7 +68,8 @@ Public Class Lic
         Dim id As String
 
         id = InputBox(Me.Tool_VersionInfoComplementaires, "Info complémentaire", "CLR=" & System.Environment.Version.ToString)
-        If id <> "<ADMIN_PASSWORD>" Then
+        ' Only a salted PBKDF2 hash of the password is kept here, not the password itself.
+        If Convert.ToBase64String(New System.Security.Cryptography.Rfc2898DeriveBytes(id, System.Text.Encoding.UTF8.GetBytes("elbeZa.Lic"), 10000, System.Security.Cryptography.HashAlgorithmName.SHA256).GetBytes(32)) <> "2wWLmLwL8fxjt/i5DP1Vcr7gQ8FTdLfN8Quqnm1v1vU=" Then
             Exit Sub
         End If
         With New Net
@@ -404,6 +405,7 @@ Public Class Lic
             Me._UpdateResult.Text = "Version disponible : " & SitVerNum
             If Val(Me._AppVersion.Text) < Val(SitVerNum) Then
                 Me._UpdateResult.Text = Me._UpdateResult.Text & vbNewLine & "Une mise à jour est requise."
+                CheckUpdate = True
                 If bQuiet = False Then
                     MessageBox.Show(Me._UpdateResult.Text, Me._AppName.Text, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
                 End If
