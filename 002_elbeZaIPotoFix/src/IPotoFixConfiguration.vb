@@ -592,7 +592,7 @@ Public Class IPotoFixConfiguration
 
     <Category("4 - Détection de connexion et d'IP"), _
      Description("Facultatif : (par défaut False=NON) Indique s'il faut activer la recherche d'IP en interrogant un serveur. Cas des routeurs."), _
-     DefaultValue("0"), _
+     DefaultValue(False), _
      Browsable(True), [ReadOnly](False), _
      Bindable(False), _
      DesignOnly(False)> _
@@ -865,7 +865,7 @@ Public Class IPotoFixConfiguration
 
     <Category("7 - Actions personnalisées & divers"), _
      Description("Facultatif : au démarrage, indique s'il faut réduire IPotoFix en icône système. (par défaut False=NON)"), _
-     DefaultValue("0"), _
+     DefaultValue(False), _
      Browsable(True), [ReadOnly](False), _
      Bindable(False), _
      DesignOnly(False)> _

@@ -456,8 +456,8 @@ Public Class IPotoFixFrmMain
         ' On Error Resume Next keeps a failed tooltip assignment from stopping the method. The
         ' window is already hidden and the icon shown by then.
         On Error Resume Next
-        If s.Length > 64 Then
-            NotifyIcon1.Text = s.Substring(1, 64)
+        If s.Length > 63 Then
+            NotifyIcon1.Text = s.Substring(0, 63)
         Else
             NotifyIcon1.Text = s
         End If
@@ -750,6 +750,8 @@ Public Class IPotoFixFrmMain
         Else
             dlg.CheckUpdate(False)
         End If
+        dlg.Dispose()
+        If Not IsNothing(appImage) Then appImage.Dispose()
         dlg = Nothing
 
     End Sub
@@ -833,8 +835,10 @@ Public Class IPotoFixFrmMain
                 sMaDernièreIP = ""
 
                 TenterConnexionRas()
-                UpdateNow(bQuiet, bOpen)
+                ' Checks again only once the dial has brought the connection up, so a failed dial
+                ' does not start over.
                 bMonPrgMainIsReentrant = False
+                If oNet.IsAccessibleWebSite(IPotoFixCurrentCfg.TestUrl) Then UpdateNow(bQuiet, bOpen)
             End If
 
 
@@ -846,13 +850,22 @@ Public Class IPotoFixFrmMain
             bCnxFerméeDéjàLogué = False
 
             ' On vérifie le changement de l'IP
-            If IPotoFixCurrentCfg.CheckIPOnLine Then
-                ' CheckIPOnLine chooses the external lookup. Otherwise the first address of the
-                ' local host entry is used, which behind a router is the private address.
-                sNewIP = MonIpVuDeLexterieur()
-            Else
-                sNewIP = MonIpLocale()
-            End If
+            ' A failed lookup ends this check and clears the guard, so the next tick tries again.
+            Try
+                If IPotoFixCurrentCfg.CheckIPOnLine Then
+                    ' CheckIPOnLine chooses the external lookup. Otherwise the first address of the
+                    ' local host entry is used, which behind a router is the private address.
+                    sNewIP = MonIpVuDeLexterieur()
+                Else
+                    sNewIP = MonIpLocale()
+                End If
+            Catch ex As Exception
+                Me.Cursor = Cursors.Default
+                StatusBarPanel1.Text = " Recherche d'IP : " & ex.Message
+                AjouterAuLog("Recherche d'IP : " & ex.Message, False)
+                bMonPrgMainIsReentrant = False
+                Exit Function
+            End Try
             ' An empty result counts as an IP like any other. After sMaDernièreIP has been reset
             ' to "", an empty lookup result compares equal and does not trigger a publish.
             If sMaDernièreIP <> sNewIP Then
@@ -1246,7 +1259,6 @@ Public Class IPotoFixFrmMain
                     Else
                         AjouterAuLog("Page " & IPotoFixCurrentCfg.WebPageName & " transférée avec succés : connexion fermée (" & IPotoFixCurrentCfg.WebPageUrl2 & ")", False)
                     End If
-                    bRetenterEnvoiPageWeb = False
                 Else
                     AjouterAuLog("Page " & IPotoFixCurrentCfg.WebPageName & " non transférée (retente dans qq instant). (" & IPotoFixCurrentCfg.WebPageUrl2 & ")", False)
                     bRetenterEnvoiPageWeb = True

@@ -119,7 +119,7 @@ Module modIpotoFix
     ' Retourne le timestamp depuis le quel le PC tourne
     Friend Function OrdiAllumerDepuis() As String
         ' TickCount is in milliseconds, so 90061000 gives 1 day, 1 hour, 1 minute and 1 second.
-        Dim MaintenantAllume As TimeSpan = TimeSpan.FromSeconds(Environment.TickCount / 1000)
+        Dim MaintenantAllume As TimeSpan = TimeSpan.FromSeconds((Environment.TickCount And &HFFFFFFFFL) / 1000)
         Dim sinceStart As DateTime = DateTime.Now.Subtract(MaintenantAllume)
 
         Return "L'ordinateur est démarré depuis " & sinceStart.ToString("dddd d MMMM yyyy, HH:mm:ss") & " soit " & TimeStampDureeEnTexte(MaintenantAllume)

@@ -65,6 +65,13 @@ Public Class PublishTests
         Dim f As IPotoFixFrmMain = Publisher()
         File.WriteAllText(Path.Combine(S.Root, "autre.htm"), "autre")
         Settings(f).WebPageUrl = S.Url("autre.htm")
+        ' The second server's page is served right, which must not cancel the first one's retry
+        With Settings(f)
+            .FTPServer2 = .FTPServer
+            .FTPLogin2 = .FTPLogin
+            .FTPPassword2 = .FTPPassword
+            .WebPageUrl2 = S.Url("ipotofix.htm")
+        End With
         Boxes(Sub() f.mnuActionUpdateOpen.PerformClick())
         Assert.Contains("Page ipotofix.htm non transférée (retente dans qq instant). (" & S.Url("autre.htm") & ")", LogText())
 
@@ -73,6 +80,20 @@ Public Class PublishTests
         f._AutoVerifEnabled = True
         Assert.True(File.Exists(Page))
         Assert.Contains("transférée avec succés : connexion ouverte", LogText())
+        f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub FailedIPLookupIsTriedAgainOnTheNextCheck()
+        Dim f As IPotoFixFrmMain = Publisher()
+        Settings(f).CheckIPServeur = S.Url("absent.html")
+        Assert.Empty(Boxes(Sub() f._AutoVerifEnabled = True))
+        Assert.Contains("Recherche d'IP : ", LogText())
+        Assert.False(File.Exists(Page))
+
+        Settings(f).CheckIPServeur = S.Url("checkip.html")
+        f._AutoVerifEnabled = True
+        Assert.True(File.Exists(Page))
         f.Dispose()
     End Sub
 
