@@ -5,7 +5,7 @@
 # and under xvfb-run where there is no display.
 set -eu
 here=$(cd "$(dirname "$0")" && pwd)
-exe="$here/002_elbeZaIPotoFix/src/bin/Debug/net48/elbeZaIPotoFix.exe"
+exe="$here/elbeZaIPotoFix/src/bin/Debug/net48/elbeZaIPotoFix.exe"
 [ -f "$exe" ] || dotnet build "$here/IPotoFix.sln" -v q
 mkdir -p "$here/run"
 [ -x "$here/run/elbeZaIPotoFix" ] || cp "$(readlink -f "$(command -v mono)")" "$here/run/elbeZaIPotoFix"
