@@ -932,7 +932,7 @@ Public Class IPotoFixConfiguration
                     ' ToHtml writes an empty Color as an empty string, a known color by its name,
                     ' and any other color as "#RRGGBB". For example, an ARGB value of
                     ' 255,255,0,128 becomes "#FF0080". Alpha is not kept.
-                    .Write("_BGColor", Drawing.ColorTranslator.ToHtml(_BGColor).ToString, sFile)
+                    .Write("_BGColor", Drawing.ColorTranslator.ToHtml(_BGColor), sFile)
                     ' Only the font name is stored; size and style are dropped. Nothing is written
                     ' as an empty string so that loading can turn it back into Nothing.
                     If IsNothing(_FontName) Then

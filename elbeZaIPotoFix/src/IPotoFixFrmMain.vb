@@ -137,7 +137,6 @@ Public Class IPotoFixFrmMain
 
     ' Vérification du site web dans le navigateur web par défaut de windows (avec le login/pwd etc ...)
     Private Sub mnuActionVérifier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuActionVérifier.Click
-        Dim p As Process = New Process
         Try
             Process.Start(Trim(IPotoFixCurrentCfg.WebPageUrl))
         Catch ex As Exception
@@ -148,7 +147,6 @@ Public Class IPotoFixFrmMain
     End Sub
     ' Vérification du site web dans le navigateur web par défaut de windows (avec le login/pwd etc ...)
     Private Sub mnuActionVérifier2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuActionVérifier2.Click
-        Dim p As Process = New Process
         Try
             Process.Start(Trim(IPotoFixCurrentCfg.WebPageUrl2))
         Catch ex As Exception
@@ -225,7 +223,7 @@ Public Class IPotoFixFrmMain
         About_SansDlg(False)
 
         ' Dernier fichier ouvert
-        Dim exePath As String = Assembly.GetExecutingAssembly().Location.ToString
+        Dim exePath As String = Assembly.GetExecutingAssembly().Location
         ' The .cfg file next to the executable holds only the path of the last configuration,
         ' under the key "Fic". Shutdown writes it back.
         Dim cfgPath As String = Path.ChangeExtension(exePath, "cfg")
@@ -483,7 +481,7 @@ Public Class IPotoFixFrmMain
     ' Quit program
     Protected Sub Shutdown()
         ' Enregistrement confif
-        Dim exePath As String = Assembly.GetExecutingAssembly().Location.ToString
+        Dim exePath As String = Assembly.GetExecutingAssembly().Location
         Dim cfgPath As String = Path.ChangeExtension(exePath, "cfg")
         Dim oConfig As New Cfg()
         ' An unnamed configuration writes "", which makes the next start create a new
@@ -556,7 +554,6 @@ Public Class IPotoFixFrmMain
     ' Menu Aide
     Private Sub mnuAide_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAide.Click
         Dim strHelpFile As String = Path.GetDirectoryName(Application.ExecutablePath) & "\ipotofix-aide.htm"
-        Dim p As Process = New Process
         Try
             Process.Start(strHelpFile)
         Catch ex As Exception
@@ -634,7 +631,7 @@ Public Class IPotoFixFrmMain
 
     Private Sub mnuExploreLogs_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuExploreLogs.Click
         Try
-            Dim sSpecialFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData).ToString
+            Dim sSpecialFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData)
             Dim sSubFolder As String = "elbeZa\IPotoFix - Logs"
 
             Dim oDir As DirectoryInfo = New DirectoryInfo(sSpecialFolder)
@@ -645,7 +642,7 @@ Public Class IPotoFixFrmMain
             End If
 
             Dim sh As Shell32.Shell = New Shell32.ShellClass()
-            sh.Explore(Path.Combine(sSpecialFolder, sSubFolder).ToString)
+            sh.Explore(Path.Combine(sSpecialFolder, sSubFolder))
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
@@ -740,7 +737,7 @@ Public Class IPotoFixFrmMain
 
             ._LicIsRegistered = True
             ._LicIsValidEvaluationPeriod = True
-            ._LicName.Text = Environment.UserName.ToString & " - Freeware (gratuit)"
+            ._LicName.Text = Environment.UserName & " - Freeware (gratuit)"
 
             .DRP_CHARGEMENT_EN_COURS = False
         End With
@@ -828,7 +825,6 @@ Public Class IPotoFixFrmMain
                 If Not bCnxFerméeDéjàLogué Then
                     bCnxFerméeDéjàLogué = True
                     AjouterAuLog("Non connecté", False)
-                    bCnxFerméeDéjàLogué = True
                 End If
                 ' Clearing the last IP makes the first check after the connection returns count as
                 ' a change, so the page is republished.
@@ -963,7 +959,7 @@ Public Class IPotoFixFrmMain
             ' The subject starts with the current timestamp in yyyy-MM-dd HH:mm:ss form, followed
             ' by the last IP found.
             objMessage.Subject = "[" & Format(Now, "yyyy-MM-dd HH:mm:ss") & "] IPotoFix IP = " & sMaDernièreIP
-            objMessage.Body = "Machine : " & Environment.MachineName.ToString & " - Utilisateur : " & Environment.UserName.ToString & " - " & OrdiAllumerDepuis()
+            objMessage.Body = "Machine : " & Environment.MachineName & " - Utilisateur : " & Environment.UserName & " - " & OrdiAllumerDepuis()
 
             If IPotoFixCurrentCfg.Smtp <> "" Then
                 ' SmtpMail.SmtpServer is shared. Once it has been set, it stays in use for later
@@ -1028,7 +1024,6 @@ Public Class IPotoFixFrmMain
         Dim stream As StreamReader
 
         Dim sRegExp As String
-        Dim sIPFound As String
 
         If sUrl = "" Then
             strIP = ""
@@ -1051,8 +1046,7 @@ Public Class IPotoFixFrmMain
             m = r.Match(sMaPageWeb)
 
             If m.Success Then
-                sIPFound = m.Groups("match").Value
-                strIP = sIPFound
+                strIP = m.Groups("match").Value
             Else
                 strIP = ""
             End If
@@ -1288,7 +1282,6 @@ Public Class IPotoFixFrmMain
 
     ' Transfert de la page par un script de la commande ftp de windows
     Private Function EnvoyerEnFTP() As Boolean
-        Dim bRet As Boolean
         Dim strFIC As String = "C:\upload.tmp"
         If File.Exists(strFIC) Then
             Try
@@ -1374,9 +1367,7 @@ Public Class IPotoFixFrmMain
 
         ' Always True. Whether the page really arrived is decided by the caller, which downloads
         ' it again.
-        bRet = True
-
-        EnvoyerEnFTP = bRet
+        EnvoyerEnFTP = True
 
     End Function
 

@@ -14,7 +14,7 @@ Module modIpotoFix
         End If
 
         ' Le répertoire et le fichier du LOG
-        Dim sPart1 As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData).ToString
+        Dim sPart1 As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData)
         Dim sPart2 As String = "elbeZa\IPotoFix - Logs"
         Dim myInfo As New IO.DirectoryInfo(sPart1)
 
@@ -31,7 +31,7 @@ Module modIpotoFix
         Dim sVersion As String = FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly.Location).FileVersion
         ' The log folder must already exist here, because AjouterAuLog opens the file directly.
         AjouterAuLog("Démarrage de IPotoFix " & sVersion & " Sur .Net Framework " & Environment.Version.ToString & " Sur " & Environment.OSVersion.ToString & " (" & Environment.ExpandEnvironmentVariables("%SystemRoot%") & ")", False)
-        AjouterAuLog("Machine : " & Environment.MachineName.ToString & " - Utilisateur : " & Environment.UserName.ToString & " - " & OrdiAllumerDepuis(), False)
+        AjouterAuLog("Machine : " & Environment.MachineName & " - Utilisateur : " & Environment.UserName & " - " & OrdiAllumerDepuis(), False)
         AjouterAuLog("Ce fichier 'log' = " & sCurrentLogFile, False)
 
         ' Ici on démarre le programme et n'accepte pas le lancement d'un 2ème instance
