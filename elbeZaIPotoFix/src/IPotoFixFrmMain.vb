@@ -207,7 +207,7 @@ Public Class IPotoFixFrmMain
     End Sub
 
     ' Validation, Fin de session ... 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AddHandler Microsoft.Win32.SystemEvents.SessionEnding, New SessionEndingEventHandler(AddressOf SessionEnding)
 
         ' Connection au PropertyGrid 
@@ -1017,7 +1017,7 @@ Public Class IPotoFixFrmMain
         Dim m As Match
         Dim r As Regex
         Dim sUrl As String = IPotoFixCurrentCfg.CheckIPServeur
-        Dim sNewIP As String
+        Dim sStatutAvant As String
         Dim sMaPageWeb As String
         Dim req As HttpWebRequest
         Dim resp As WebResponse
@@ -1031,7 +1031,7 @@ Public Class IPotoFixFrmMain
 
             Me.Cursor = Cursors.AppStarting
             ' The status text is saved here and put back once the lookup is done.
-            sNewIP = StatusBarPanel1.Text
+            sStatutAvant = StatusBarPanel1.Text
             StatusBarPanel1.Text = " Patientez ... Recherche d'IP " & sUrl
 
             req = CType(HttpWebRequest.Create(sUrl), HttpWebRequest)
@@ -1052,7 +1052,7 @@ Public Class IPotoFixFrmMain
             End If
 
             Me.Cursor = Cursors.Default
-            StatusBarPanel1.Text = sNewIP
+            StatusBarPanel1.Text = sStatutAvant
 
         End If
 
@@ -1141,12 +1141,12 @@ Public Class IPotoFixFrmMain
         Else
 
             Dim strFicWebHtmlEnCours As String
-            Dim sNewIP As String
+            Dim sStatutAvant As String
             Dim req As HttpWebRequest
             Dim resp As WebResponse
             Dim stream As StreamReader
             Me.Cursor = Cursors.AppStarting
-            sNewIP = StatusBarPanel1.Text
+            sStatutAvant = StatusBarPanel1.Text
             StatusBarPanel1.Text = " Patientez ... Vérification de " & Url
 
             req = CType(HttpWebRequest.Create(Url), HttpWebRequest)
@@ -1158,7 +1158,7 @@ Public Class IPotoFixFrmMain
             strFicWebHtmlEnCours = stream.ReadToEnd()
             stream.Close()
 
-            StatusBarPanel1.Text = sNewIP
+            StatusBarPanel1.Text = sStatutAvant
             Me.Cursor = Cursors.Default
 
             sFicPageHtmlEncoursSurLeServeur = strFicWebHtmlEnCours

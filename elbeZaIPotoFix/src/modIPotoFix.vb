@@ -14,18 +14,18 @@ Module modIpotoFix
         End If
 
         ' Le répertoire et le fichier du LOG
-        Dim sPart1 As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData)
-        Dim sPart2 As String = "elbeZa\IPotoFix - Logs"
-        Dim myInfo As New IO.DirectoryInfo(sPart1)
+        Dim sSpecialFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData)
+        Dim sSubFolder As String = "elbeZa\IPotoFix - Logs"
+        Dim oDir As New IO.DirectoryInfo(sSpecialFolder)
 
         ' CreateSubdirectory builds both nested levels of the relative path in one call.
-        If Not IO.Directory.Exists(IO.Path.Combine(sPart1, sPart2)) Then
-            myInfo.CreateSubdirectory(sPart2)
+        If Not IO.Directory.Exists(IO.Path.Combine(sSpecialFolder, sSubFolder)) Then
+            oDir.CreateSubdirectory(sSubFolder)
         End If
 
         ' Le fichier de log
         sCurrentLogFile = "[" & Format(Now, "yyyy-MM") & "].TXT"
-        sCurrentLogFile = IO.Path.Combine(sPart1, sPart2 & "\" & sCurrentLogFile)
+        sCurrentLogFile = IO.Path.Combine(sSpecialFolder, sSubFolder & "\" & sCurrentLogFile)
 
         ' Démarrer le logger 
         Dim sVersion As String = FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly.Location).FileVersion
@@ -78,10 +78,10 @@ Module modIpotoFix
     ' Ajouter une ligne au log
     Friend Sub AjouterAuLog(ByVal sTxt As String, ByVal bIsErr As Boolean)
         ' Append mode creates the file if it is missing and allows only write access.
-        Dim InputFileStream As New IO.FileStream(sCurrentLogFile, IO.FileMode.Append, IO.FileAccess.Write)
-        Dim InputFileStreamWriter As New IO.StreamWriter(InputFileStream)
+        Dim LogFileStream As New IO.FileStream(sCurrentLogFile, IO.FileMode.Append, IO.FileAccess.Write)
+        Dim LogFileStreamWriter As New IO.StreamWriter(LogFileStream)
 
-        With InputFileStreamWriter
+        With LogFileStreamWriter
             .BaseStream.Seek(0, IO.SeekOrigin.End)
             .WriteLine("[" & Now & "]  " & sTxt)
             .Flush()
@@ -91,29 +91,29 @@ Module modIpotoFix
 
     ' Return a string representing a timespan (d:h:m)
     Friend Function TimeStampDureeEnTexte(ByVal tsTmp As TimeSpan) As String
-        Dim MyVar As String = ""
+        Dim sDuree As String = ""
         Dim days, minutes, hours, seconds As Integer
 
         days = tsTmp.Days
         ' A zero field is left out entirely; 1 day, 2 hours, 0 minutes and 5 seconds gives "1
         ' jour, 2 heures, 5 secondes."
-        If days > 1 Then MyVar &= String.Format("{0} jours, ", tsTmp.Days) _
-        Else If days = 1 Then MyVar &= String.Format("{0} jour, ", tsTmp.Days)
+        If days > 1 Then sDuree &= String.Format("{0} jours, ", tsTmp.Days) _
+        Else If days = 1 Then sDuree &= String.Format("{0} jour, ", tsTmp.Days)
 
         hours = tsTmp.Hours
-        If hours > 1 Then MyVar &= String.Format("{0} heures, ", tsTmp.Hours) _
-        Else If hours = 1 Then MyVar &= String.Format("{0} heure, ", tsTmp.Hours)
+        If hours > 1 Then sDuree &= String.Format("{0} heures, ", tsTmp.Hours) _
+        Else If hours = 1 Then sDuree &= String.Format("{0} heure, ", tsTmp.Hours)
 
         minutes = tsTmp.Minutes
-        If minutes > 1 Then MyVar &= String.Format("{0} minutes et ", tsTmp.Minutes) _
-        Else If minutes = 1 Then MyVar &= String.Format("{0} minute et ", tsTmp.Minutes)
+        If minutes > 1 Then sDuree &= String.Format("{0} minutes et ", tsTmp.Minutes) _
+        Else If minutes = 1 Then sDuree &= String.Format("{0} minute et ", tsTmp.Minutes)
 
         seconds = tsTmp.Seconds
         ' Seconds are always written, so a zero span still gives "0 seconde."
-        If seconds > 1 Then MyVar &= String.Format("{0} secondes.", tsTmp.Seconds) _
-        Else MyVar &= String.Format("{0} seconde.", tsTmp.Seconds)
+        If seconds > 1 Then sDuree &= String.Format("{0} secondes.", tsTmp.Seconds) _
+        Else sDuree &= String.Format("{0} seconde.", tsTmp.Seconds)
 
-        Return MyVar
+        Return sDuree
     End Function
 
     ' Retourne le timestamp depuis le quel le PC tourne
